@@ -25,6 +25,7 @@ Namespace PluginSystem
             eu = args(2).ToUpperInvariant() = "EU"
             file = IO.File.ReadAllBytes(path)
             Text = "Plug-in host - " & path
+            Width = 500
             Dim fileMenu As New ToolStripMenuItem("&File")
             fileMenu.DropDownItems.Add("&Save", Nothing, Sub() IO.File.WriteAllBytes(path, file))
             MainMenuStrip = New MenuStrip()
