@@ -1,9 +1,13 @@
 Imports PluginSystem
 
 Public Class Tests
+    Implements IDisposable
+
+    Private path As String
+    Private h As Host
 
     ' A file that holds the trial record table and two lists, with an unchanged copy beside it.
-    Private Shared Function StartHost(ByVal version As String, Optional ByRef path As String = Nothing) As Host
+    Private Sub StartHost(ByVal version As String)
         Dim shift As Integer = If(version = "EU", -16, 0)
         Dim bytes(&H3F0000 - 1) As Byte
         For i As Integer = 0 To bytes.Length - 1
@@ -22,19 +26,24 @@ Public Class Tests
         IO.File.WriteAllBytes(path, bytes)
         IO.File.WriteAllBytes(path & ".clean", bytes)
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
-        Dim h As New Host({path, path & ".clean", version, IO.Path.Combine(dir, "CodeSwitch.dll"), IO.Path.Combine(dir, "TrialListEdit.dll")})
+        h = New Host({path, path & ".clean", version, IO.Path.Combine(dir, "CodeSwitch.dll"), IO.Path.Combine(dir, "TrialListEdit.dll")})
         h.Show()
-        Return h
-    End Function
+    End Sub
 
-    Private Shared Function Item(ByVal h As Host, ByVal text As String) As ToolStripMenuItem
+    Public Sub Dispose() Implements IDisposable.Dispose
+        h.Dispose()
+        IO.File.Delete(path)
+        IO.File.Delete(path & ".clean")
+    End Sub
+
+    Private Function Item(ByVal text As String) As ToolStripMenuItem
         Return h.MainMenuStrip.Items.OfType(Of ToolStripMenuItem)().Single(Function(m) m.Text = text)
     End Function
 
     ' Clicks the menu item and returns the plug-in window that it shows.
-    Private Shared Function Open(ByVal h As Host, ByVal text As String) As Form
+    Private Function Open(ByVal text As String) As Form
         Dim shown As List(Of Form) = Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Visible).ToList()
-        Item(h, text).PerformClick()
+        Item(text).PerformClick()
         Return Application.OpenForms.OfType(Of Form)().Single(Function(f) f.Visible AndAlso Not shown.Contains(f))
     End Function
 
@@ -59,11 +68,10 @@ Public Class Tests
 
     <Fact>
     Public Sub J1_HostShowsBothPluginsAndSaves()
-        Dim path As String = Nothing
-        Dim h As Host = StartHost("US", path)
-        Dim code As ToolStripMenuItem = Item(h, "Co&de Switch")
-        Dim trial As ToolStripMenuItem = Item(h, "&Trial level list editor")
-        Dim f As Form = Open(h, "&Trial level list editor")
+        StartHost("US")
+        Dim code As ToolStripMenuItem = Item("Co&de Switch")
+        Dim trial As ToolStripMenuItem = Item("&Trial level list editor")
+        Dim f As Form = Open("&Trial level list editor")
         Assert.True(trial.Checked)
         Assert.Equal("Form1", f.Name)
         trial.PerformClick()
@@ -73,28 +81,25 @@ Public Class Tests
         h.file(5) = 77
         CType(h.MainMenuStrip.Items(0), ToolStripMenuItem).DropDownItems(0).PerformClick()
         Assert.Equal(77, IO.File.ReadAllBytes(path)(5))
-        h.Dispose()
     End Sub
 
     <Theory, InlineData("US", 0), InlineData("EU", &H50)>
     Public Sub J2_CodeSwitchTicksSwitchedOffBlocks(ByVal version As String, ByVal shift As Integer)
-        Dim h As Host = StartHost(version)
+        StartHost(version)
         Dim b As List(Of Tuple(Of Integer, Integer)) = Blocks()
         h.file(b(1).Item1 + shift) = &H90
-        Dim checks As List(Of CheckBox) = Boxes(Open(h, "Co&de Switch"))
+        Dim checks As List(Of CheckBox) = Boxes(Open("Co&de Switch"))
         Assert.Equal(b.Count, checks.Count)
         Assert.Equal(Enumerable.Range(0, b.Count).Select(Function(i) i = 1), checks.Select(Function(c) c.Checked))
-        h.Dispose()
     End Sub
 
     <Fact>
     Public Sub J3_J4_CodeSwitchFillsAndRestoresBlock()
-        Dim path As String = Nothing
-        Dim h As Host = StartHost("EU", path)
+        StartHost("EU")
         Dim b As Tuple(Of Integer, Integer) = Blocks()(1)
         Dim first As Integer = b.Item1 + &H50, last As Integer = first + b.Item2 - 1
         Dim clean As Byte() = IO.File.ReadAllBytes(path & ".clean")
-        Dim box As CheckBox = Boxes(Open(h, "Co&de Switch"))(1)
+        Dim box As CheckBox = Boxes(Open("Co&de Switch"))(1)
         ClickBox(box)
         Assert.True(box.Checked)
         Assert.All(h.file.Skip(first).Take(b.Item2), Sub(x) Assert.Equal(&H90, x))
@@ -103,27 +108,25 @@ Public Class Tests
         ClickBox(box)
         Assert.False(box.Checked)
         Assert.Equal(clean, h.file)
-        h.Dispose()
     End Sub
 
     <Fact>
     Public Sub J7_CodeSwitchClosesAndReopensAfresh()
-        Dim h As Host = StartHost("US")
-        Dim f As Form = Open(h, "Co&de Switch")
+        StartHost("US")
+        Dim f As Form = Open("Co&de Switch")
         f.Close()
         Assert.False(f.Visible)
-        Assert.False(Item(h, "Co&de Switch").Checked)
+        Assert.False(Item("Co&de Switch").Checked)
         h.file(Blocks()(0).Item1) = &H90
-        Assert.Same(f, Open(h, "Co&de Switch"))
+        Assert.Same(f, Open("Co&de Switch"))
         Assert.Equal({True, False}, Boxes(f).Take(2).Select(Function(c) c.Checked))
         Assert.Equal(Blocks().Count, Boxes(f).Count)
-        h.Dispose()
     End Sub
 
     <Theory, InlineData("US"), InlineData("EU")>
     Public Sub J5_TrialListShowsEntries(ByVal version As String)
-        Dim h As Host = StartHost(version)
-        Dim f As Form = Open(h, "&Trial level list editor")
+        StartHost(version)
+        Dim f As Form = Open("&Trial level list editor")
         Assert.Equal(0, Ctl(f, "ComboBox1").SelectedIndex)
         Assert.Equal("/2", Ctl(f, "Label1").Text)
         Assert.Equal(1, Ctl(f, "ComboBox2").SelectedIndex)
@@ -132,34 +135,31 @@ Public Class Tests
         Assert.Equal("/4", Ctl(f, "Label1").Text)
         Assert.Equal(4, Ctl(f, "ComboBox2").SelectedIndex)
         Assert.Equal(3D, Ctl(f, "NumericUpDown2").Value)
-        h.Dispose()
     End Sub
 
     <Fact>
     Public Sub J6_TrialListWritesStageAndAct()
-        Dim h As Host = StartHost("US")
-        Dim f As Form = Open(h, "&Trial level list editor")
+        StartHost("US")
+        Dim f As Form = Open("&Trial level list editor")
         Ctl(f, "ComboBox1").SelectedIndex = 1
         Ctl(f, "NumericUpDown1").Value = 2
         Ctl(f, "ComboBox2").SelectedIndex = 10
         Ctl(f, "NumericUpDown2").Value = 6
         Assert.Equal({2, 1, 10, 6, 4, 3}, h.file.Skip(&H2102).Take(6).Select(Function(x) CInt(x)))
-        h.Dispose()
     End Sub
 
     <Fact>
     Public Sub J7_TrialListClosesAndReopensAfresh()
-        Dim h As Host = StartHost("US")
-        Dim f As Form = Open(h, "&Trial level list editor")
+        StartHost("US")
+        Dim f As Form = Open("&Trial level list editor")
         Ctl(f, "ComboBox1").SelectedIndex = 1
         f.Close()
         Assert.False(f.Visible)
-        Assert.False(Item(h, "&Trial level list editor").Checked)
+        Assert.False(Item("&Trial level list editor").Checked)
         h.file(&H3EF5F0) = 8
-        Assert.Same(f, Open(h, "&Trial level list editor"))
+        Assert.Same(f, Open("&Trial level list editor"))
         Assert.Equal(0, Ctl(f, "ComboBox1").SelectedIndex)
         Assert.Equal("/7", Ctl(f, "Label1").Text)
-        h.Dispose()
     End Sub
 
 End Class
