@@ -1,6 +1,5 @@
 ' Stand-in for the editor program that loads these plug-ins: a plain window that does the host's
 ' part and no more. Start: PluginHost.exe <file> <unchanged copy or ""> <US|EU> <plug-in DLL>...
-Imports System.Reflection
 
 Namespace PluginSystem
 
@@ -32,7 +31,7 @@ Namespace PluginSystem
             MainMenuStrip.Items.Add(fileMenu)
             Controls.Add(MainMenuStrip)
             For i As Integer = 3 To args.Length - 1
-                For Each t As Type In Assembly.LoadFrom(args(i)).GetExportedTypes()
+                For Each t As Type In Reflection.Assembly.LoadFrom(args(i)).GetExportedTypes()
                     If GetType(IPlugin).IsAssignableFrom(t) AndAlso Not t.IsAbstract Then
                         CType(Activator.CreateInstance(t), IPlugin).Initialize(Me)
                     End If
