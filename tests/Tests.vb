@@ -113,14 +113,15 @@ Public Class Tests
     <Fact>
     Public Sub J7_CodeSwitchClosesAndReopensAfresh()
         StartHost("US")
+        Dim b As List(Of Tuple(Of Integer, Integer)) = Blocks()
         Dim f As Form = Open("Co&de Switch")
         f.Close()
         Assert.False(f.Visible)
         Assert.False(Item("Co&de Switch").Checked)
-        h.file(Blocks()(0).Item1) = &H90
+        h.file(b(0).Item1) = &H90
         Assert.Same(f, Open("Co&de Switch"))
         Assert.Equal({True, False}, Boxes(f).Take(2).Select(Function(c) c.Checked))
-        Assert.Equal(Blocks().Count, Boxes(f).Count)
+        Assert.Equal(b.Count, Boxes(f).Count)
     End Sub
 
     <Theory, InlineData("US"), InlineData("EU")>
