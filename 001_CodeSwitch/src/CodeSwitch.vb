@@ -46,6 +46,9 @@ Public Class CodeSwitch : Implements PluginSystem.IPlugin
 
             Me.SuspendLayout()
             TableLayoutPanel1.SuspendLayout()
+            Do While TableLayoutPanel1.Controls.Count > 0
+                TableLayoutPanel1.Controls(0).Dispose()
+            Loop
             TableLayoutPanel1.Controls.Clear()
             codes = New ObjectModel.Collection(Of Code)
 
