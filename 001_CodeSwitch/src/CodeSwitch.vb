@@ -35,7 +35,7 @@ Public Class CodeSwitch : Implements PluginSystem.IPlugin
     ''' This runs on every show, so the list and the clean copy are rebuilt against the current
     ''' file.
     ''' </summary>
-    Private Sub CodeSwitch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+    Private Sub CodeSwitch_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Me.Visible Then
             If String.IsNullOrEmpty(ObjHost.CleanFile) Then
                 MsgBox("To use this feature, you must select an unchanged sonic.exe to use for restoring code." & vbCrLf & _
