@@ -65,9 +65,8 @@ Public Class CodeSwitch : Implements PluginSystem.IPlugin
                 newcheckbox = New CheckBox()
 
                 newcheckbox.Text = codes(i).description
-                ' A block counts as switched off when its first byte is already &H90. 80 is the
-                ' same offset as the &H50 used when patching.
-                newcheckbox.Checked = (ObjHost.file(ObjHost.AdjustEU(codes(i).address, 80)) = &H90)
+                ' A block counts as switched off when its first byte is already &H90.
+                newcheckbox.Checked = (ObjHost.file(ObjHost.AdjustEU(codes(i).address, &H50)) = &H90)
                 newcheckbox.AutoEllipsis = True
                 newcheckbox.Dock = DockStyle.Fill
 
