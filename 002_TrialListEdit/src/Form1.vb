@@ -40,10 +40,10 @@ Public Class Form1
 
         NumericUpDown1.Value = 0
 
-        LoadData2()
+        LoadEntry()
     End Sub
 
-    Private Sub LoadData2() Handles NumericUpDown1.ValueChanged
+    Private Sub LoadEntry() Handles NumericUpDown1.ValueChanged
 
         ' Entries are two bytes, stage then act; entry 3 sits at listaddress+6 and +7.
         ComboBox2.SelectedIndex = ObjHost.file(listaddress + NumericUpDown1.Value * 2)
@@ -56,6 +56,6 @@ Public Class Form1
     End Sub
 
     Private Sub NumericUpDown2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown2.ValueChanged
-        ObjHost.file(listaddress + 1 + NumericUpDown1.Value * 2) = CByte(NumericUpDown2.Value)
+        ObjHost.file(listaddress + 1 + NumericUpDown1.Value * 2) = NumericUpDown2.Value
     End Sub
 End Class
